@@ -93,8 +93,8 @@ Public Class frmMain
             If sfd.FileName = "" Then Exit Sub 'if cancel, then exit sub
 
             ivaud.Filepath = sfd.FileName
-            ' Filename keeps only the part after the last backslash. Filepath keeps the full path.
-            Dim sfile() As String = Split(sfd.FileName, "\")
+            ' Filename keeps only the part after the last backslash or slash. Filepath keeps the full path.
+            Dim sfile() As String = Split(sfd.FileName.Replace("/", "\"), "\")
             ivaud.Filename = sfile(UBound(sfile))
         End If
 

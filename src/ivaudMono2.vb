@@ -82,7 +82,7 @@ Public Class ivaudMono2
         'Initialize the Properties
         Type = ivaud.ivaudType.Mono2
         Filepath = Filename
-        Dim arrFile() As String = Split(Filepath, "\")
+        Dim arrFile() As String = Split(Filepath.Replace("/", "\"), "\")
         Me.Filename = arrFile(UBound(arrFile))
         'If we were passed anothing other than a null string as a
         'parent then we want to read and initialize this IS object

@@ -132,9 +132,9 @@ Partial Public Class ivaudMulti
 
         Me.Filepath = Filename
 
-        ' Filename becomes the text after the last backslash, or the whole path when there is
-        ' none.
-        Dim s() As String = Split(Filepath, "\")
+        ' Filename becomes the text after the last backslash or slash, or the whole path when
+        ' there is none.
+        Dim s() As String = Split(Filepath.Replace("/", "\"), "\")
         Me.Filename = s(UBound(s))
 
         If Not Filename = "" Then
@@ -226,12 +226,6 @@ DIE:
         ' Requires Decompress to have filled PCM(Index).Data with at least numSamples16Bit * 2
         ' bytes.
         Array.Copy(PCM(Index).Data, 0, buffer, 44, channelInfo(Index).numSamples16Bit * 2)
-
-        If My.Computer.FileSystem.FileExists("c:\TEST.WAV") Then
-            My.Computer.FileSystem.DeleteFile("c:\TEST.WAV")
-        End If
-
-        My.Computer.FileSystem.WriteAllBytes("c:\TEST.WAV", buffer, False)
 
         If bLoop Then
             ' Background modes return at once; StopPlayback ends the sound, including a loop.
