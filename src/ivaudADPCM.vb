@@ -191,4 +191,39 @@ DIE:
 
         Return ADPCMData
     End Function
+
+    ''' <summary>
+    ''' The checks a WAV passes before it replaces a sound: a valid WAV, 16-bit, mono, and a Yes from
+    ''' the user where its SampleRate differs from OriginalRate. tmpInfo gets the WAV's header.
+    ''' </summary>
+    Public Function CheckImport(ByVal Filename As String, ByVal OriginalRate As UShort, ByRef tmpInfo As ivaud.FileInfo) As Boolean
+        If Not GetHeader(Filename, tmpInfo) Then
+            MsgBox(Filename & " is not a valid PCM audio file.", MsgBoxStyle.OkOnly, "Invalid Format")
+            Exit Function
+        Else
+            If tmpInfo.BitRate <> 16 Then 'Gotta have 16-bit PCM
+                MsgBox("You are attempting to import a non 16-Bit ADPCM audio file." & vbNewLine & _
+                        "GTA-IV only supports the following audio format:" & vbNewLine & vbNewLine & _
+                        "PCM Signed 16-Bit, little endian, mono", MsgBoxStyle.OkOnly, "Incompatible ADPCM: Non 16-Bit")
+                Exit Function
+            ElseIf tmpInfo.numChannels <> 1 Then 'Gotta have Mono audio
+                MsgBox("You are attempting to import a non mono ADPCM audio file." & vbNewLine & _
+                        "GTA-IV only supports the following audio format:" & vbNewLine & vbNewLine & _
+                        "PCM Signed 16-Bit, little endian, mono", MsgBoxStyle.OkOnly, "Incompatible ADPCM: Non Mono")
+                Exit Function
+            Else 'Check the files SampleRate
+                ' A different rate is allowed only after the user answers Yes, and the imported
+                ' rate is then stored for the clip.
+                If tmpInfo.SampleRate <> OriginalRate Then
+                    Dim msgResult As MsgBoxResult
+                    msgResult = MsgBox("The SampleRate of the file you are attempting to import differs from the original:" & vbNewLine & _
+                                           "Original: " & OriginalRate & "Hz" & vbNewLine & _
+                                           "Imported: " & tmpInfo.SampleRate & "Hz" & vbNewLine & vbNewLine & _
+                                           "It is recommended that you import files which match the original SampleRate. Continue anyway?", MsgBoxStyle.YesNo, "SampleRate Warning")
+                    If msgResult = MsgBoxResult.No Then Exit Function
+                End If
+                Return True
+            End If
+        End If
+    End Function
 End Class

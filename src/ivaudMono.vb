@@ -228,58 +228,32 @@ Err:
         Dim importVBADPCM As New ivaudADPCM
         Dim tmpInfo As GTA_IVaud.ivaud.FileInfo
         tmpInfo = New GTA_IVaud.ivaud.FileInfo
-        If Not importVBADPCM.GetHeader(Filename, tmpInfo) Then
-            MsgBox(Filename & " is not a valid PCM audio file.", MsgBoxStyle.OkOnly, "Invalid Format")
-            Exit Function
-        Else
-            If tmpInfo.BitRate <> 16 Then 'Gotta have 16-bit PCM
-                MsgBox("You are attempting to import a non 16-Bit ADPCM audio file." & vbNewLine & _
-                        "GTA-IV only supports the following audio format:" & vbNewLine & vbNewLine & _
-                        "PCM Signed 16-Bit, little endian, mono", MsgBoxStyle.OkOnly, "Incompatible ADPCM: Non 16-Bit")
-                Exit Function
-            ElseIf tmpInfo.numChannels <> 1 Then 'Gotta have Mono audio
-                MsgBox("You are attempting to import a non mono ADPCM audio file." & vbNewLine & _
-                        "GTA-IV only supports the following audio format:" & vbNewLine & vbNewLine & _
-                        "PCM Signed 16-Bit, little endian, mono", MsgBoxStyle.OkOnly, "Incompatible ADPCM: Non Mono")
-                Exit Function
-            Else 'Check the files SampleRate
-                ' A different rate is allowed only after the user answers Yes, and the imported
-                ' rate is then stored for the clip.
-                If tmpInfo.SampleRate <> BlockInfo(Index).sampleRate Then
-                    Dim msgResult As MsgBoxResult
-                    msgResult = MsgBox("The SampleRate of the file you are attempting to import differs from the original:" & vbNewLine & _
-                                           "Original: " & BlockInfo(Index).sampleRate & "Hz" & vbNewLine & _
-                                           "Imported: " & tmpInfo.SampleRate & "Hz" & vbNewLine & vbNewLine & _
-                                           "It is recommended that you import files which match the original SampleRate. Continue anyway?", MsgBoxStyle.YesNo, "SampleRate Warning")
-                    If msgResult = MsgBoxResult.No Then Exit Function
-                End If
-                'Replace audio
-                Dim tmpData() As Byte
-                tmpData = importVBADPCM.GetData(Filename)
-                ReDim PCM(Index).Data(UBound(tmpData))
-                PCM(Index).Data = tmpData
-                ' UBound is one less than the array length. Save writes UBound bytes, so this
-                ' count matches what lands in the file.
-                BlockInfo(Index).numSamplesInBytes = UBound(PCM(Index).Data)
-                ' "/" yields a Double that is rounded to Integer. Example: 2000 bytes give 1000
-                ' samples, and an odd 1001 gives 500.5, which rounds to the even 500.
-                BlockInfo(Index).numSamples16Bit = (BlockInfo(Index).numSamplesInBytes / 2)
-                BlockInfo(Index).sampleRate = tmpInfo.SampleRate
-                'Adjust Block Offsets
-                Dim fLoc As Long = 0
-                For a As Integer = 0 To Header.numBlocks - 1
-                    BlockInfo(a).offset = fLoc
-                    ' Offsets are rebuilt as a running sum of clip size plus gap, the same bytes
-                    ' Save writes. Example: a 1000-byte clip with a 24-byte gap, then a 500-byte
-                    ' clip, gives offsets 0 and 1024. The last clip's pad has upper bound 0, so it
-                    ' adds nothing.
-                    fLoc = fLoc + BlockInfo(a).numSamplesInBytes + UBound(PCM(a).pad)
-                Next
-                ' Marks the bank as changed; nothing is written until Save runs.
-                bNeedSave = True
-                Return True
-            End If
-        End If
+        If Not importVBADPCM.CheckImport(Filename, BlockInfo(Index).sampleRate, tmpInfo) Then Exit Function
+        'Replace audio
+        Dim tmpData() As Byte
+        tmpData = importVBADPCM.GetData(Filename)
+        ReDim PCM(Index).Data(UBound(tmpData))
+        PCM(Index).Data = tmpData
+        ' UBound is one less than the array length. Save writes UBound bytes, so this
+        ' count matches what lands in the file.
+        BlockInfo(Index).numSamplesInBytes = UBound(PCM(Index).Data)
+        ' "/" yields a Double that is rounded to Integer. Example: 2000 bytes give 1000
+        ' samples, and an odd 1001 gives 500.5, which rounds to the even 500.
+        BlockInfo(Index).numSamples16Bit = (BlockInfo(Index).numSamplesInBytes / 2)
+        BlockInfo(Index).sampleRate = tmpInfo.SampleRate
+        'Adjust Block Offsets
+        Dim fLoc As Long = 0
+        For a As Integer = 0 To Header.numBlocks - 1
+            BlockInfo(a).offset = fLoc
+            ' Offsets are rebuilt as a running sum of clip size plus gap, the same bytes
+            ' Save writes. Example: a 1000-byte clip with a 24-byte gap, then a 500-byte
+            ' clip, gives offsets 0 and 1024. The last clip's pad has upper bound 0, so it
+            ' adds nothing.
+            fLoc = fLoc + BlockInfo(a).numSamplesInBytes + UBound(PCM(a).pad)
+        Next
+        ' Marks the bank as changed; nothing is written until Save runs.
+        bNeedSave = True
+        Return True
 
     End Function
     Public Function Extract(ByVal Index As Integer) As Array Implements ivaud.Extract

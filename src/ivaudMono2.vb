@@ -204,23 +204,100 @@ Public Class ivaudMono2
         On Error GoTo Err
         Dim objFileStream As System.IO.FileStream
         Dim objBinaryWriter As System.IO.BinaryWriter
-        objFileStream = New System.IO.FileStream("", System.IO.FileMode.Create, System.IO.FileAccess.Write)
+        Dim nIndex As Integer
+        objFileStream = New System.IO.FileStream(Me.Filepath, System.IO.FileMode.Create, System.IO.FileAccess.Write)
         objBinaryWriter = New System.IO.BinaryWriter(objFileStream)
+        ' The same order and sizes that Read parses.
         With objBinaryWriter
-
+            .Write(Header.offsetBlockInfo)
+            .Write(Header.unk1Reserved)
+            .Write(Header.unk2Offset)
+            .Write(Header.unk3Reserved)
+            .Write(Header.numBlocks)
+            .Write(Header.unk4Reserved)
+            .Write(Header.headerSize)
+            For nIndex = 0 To Header.numBlocks - 1
+                .Write(InfoHeader(nIndex).offset)
+                .Write(InfoHeader(nIndex).unk1Reserved)
+                .Write(InfoHeader(nIndex).hash)
+                .Write(InfoHeader(nIndex).size)
+            Next
+            For nIndex = 0 To Header.numBlocks - 1
+                .Write(BlockInfo(nIndex).offset)
+                .Write(BlockInfo(nIndex).unk2Reserved)
+                .Write(BlockInfo(nIndex).hash)
+                .Write(BlockInfo(nIndex).numSamplesInBytes)
+                .Write(BlockInfo(nIndex).numSamples16Bit)
+                .Write(BlockInfo(nIndex).unk5)
+                .Write(BlockInfo(nIndex).sampleRate)
+                .Write(BlockInfo(nIndex).unk6)
+                .Write(BlockInfo(nIndex).unk7)
+                .Write(BlockInfo(nIndex).offsetToStates)
+                .Write(BlockInfo(nIndex).unk9Reserved)
+                .Write(BlockInfo(nIndex).unk10)
+                .Write(BlockInfo(nIndex).unk11)
+                .Write(BlockInfo(nIndex).unk12)
+                .Write(BlockInfo(nIndex).unk13)
+                .Write(BlockInfo(nIndex).numStates)
+                For k As Integer = 0 To BlockInfo(nIndex).numStates - 1
+                    .Write(BlockInfo(nIndex).states(k).index)
+                    .Write(BlockInfo(nIndex).states(k).valprev)
+                Next
+            Next
+            .Write(Pad, 0, UBound(Pad))
+            For nIndex = 0 To Header.numBlocks - 1
+                .Write(PCM(nIndex).Data, 0, UBound(PCM(nIndex).Data))
+                If nIndex <> Header.numBlocks - 1 Then .Write(PCM(nIndex).pad, 0, UBound(PCM(nIndex).pad))
+            Next
         End With
         objFileStream.Close()
         Return True
 Err:
+        If objFileStream IsNot Nothing Then objFileStream.Close()
         Return False
     End Function
 
+    ''' <summary>
+    ''' As ivaudMono.Replace: the clip and its sizes and rate are replaced and the block offsets laid
+    ''' again. The state tables stay as read.
+    ''' </summary>
     Public Function Replace(ByVal Index As Integer, ByVal Filename As String) As Boolean Implements ivaud.Replace
+        If Not My.Computer.FileSystem.FileExists(Filename) Then Exit Function
 
+        Dim importVBADPCM As New ivaudADPCM
+        Dim tmpInfo As New ivaud.FileInfo
+        If Not importVBADPCM.CheckImport(Filename, BlockInfo(Index).sampleRate, tmpInfo) Then Exit Function
+        PCM(Index).Data = importVBADPCM.GetData(Filename)
+        BlockInfo(Index).numSamplesInBytes = UBound(PCM(Index).Data)
+        BlockInfo(Index).numSamples16Bit = (BlockInfo(Index).numSamplesInBytes / 2)
+        BlockInfo(Index).sampleRate = tmpInfo.SampleRate
+        Dim fLoc As Long = 0
+        For a As Integer = 0 To Header.numBlocks - 1
+            BlockInfo(a).offset = fLoc
+            fLoc = fLoc + BlockInfo(a).numSamplesInBytes + UBound(PCM(a).pad)
+        Next
+        bNeedSave = True
+        Return True
     End Function
+
     Public Function Extract(ByVal Index As Integer) As Array Implements ivaud.Extract
-        Dim tmpArray As Array = Nothing
-        Return tmpArray
+        Dim tmpVBADPCM As New ivaudADPCM
+        'Make Header
+        Dim tmpHeader() As Byte
+        ' GetInfo reports isCompressed True. Only the first 44 bytes of the returned header are
+        ' used.
+        tmpHeader = tmpVBADPCM.MakeHeader(GetInfo(Index))
+        'Copy Audio To Extended Header
+        Dim tmpFile() As Byte, tmpLen As Integer
+        tmpLen = UBound(tmpHeader)
+        ' An upper bound of 43 + UBound + 1 gives a length of 45 + numSamplesInBytes: 44 header
+        ' bytes plus every element of Data.
+        ReDim tmpFile(43 + UBound(PCM(Index).Data) + 1)
+        Array.Copy(tmpHeader, 0, tmpFile, 0, 44) 'Copy Header
+        ' Copies UBound(Data) bytes, which equals numSamplesInBytes: all the bytes read for the
+        ' clip.
+        Array.Copy(PCM(Index).Data, 0, tmpFile, 44, UBound(PCM(Index).Data)) 'Copy Audio
+        Return tmpFile
     End Function
 
     Public Function GetInfo(ByVal Index As Integer) As ivaud.FileInfo Implements ivaud.GetInfo
@@ -242,22 +319,8 @@ Err:
     End Function
 
     Public Sub Play(ByVal Index As Integer, Optional ByVal bLoop As Boolean = False) Implements ivaud.Play
-        Dim tmpVBADPCM As New ivaudADPCM
-        'Make Header
-        Dim tmpHeader() As Byte
-        ' GetInfo reports isCompressed True. Only the first 44 bytes of the returned header are
-        ' used.
-        tmpHeader = tmpVBADPCM.MakeHeader(GetInfo(Index))
-        'Copy Audio To Extended Header
-        Dim tmpFile() As Byte, tmpLen As Integer
-        tmpLen = UBound(tmpHeader)
-        ' An upper bound of 43 + UBound + 1 gives a length of 45 + numSamplesInBytes: 44 header
-        ' bytes plus every element of Data.
-        ReDim tmpFile(43 + UBound(PCM(Index).Data) + 1)
-        Array.Copy(tmpHeader, 0, tmpFile, 0, 44) 'Copy Header
-        ' Copies UBound(Data) bytes, which equals numSamplesInBytes: all the bytes read for the
-        ' clip.
-        Array.Copy(PCM(Index).Data, 0, tmpFile, 44, UBound(PCM(Index).Data)) 'Copy Audio
+        'The same WAV image that Extract builds
+        Dim tmpFile() As Byte = Extract(Index)
         If bLoop Then
             My.Computer.Audio.Play(tmpFile, AudioPlayMode.BackgroundLoop)
         Else

@@ -159,25 +159,98 @@ Partial Public Class ivaudMulti
         Dim bw As IO.BinaryWriter
         Dim output As IO.FileStream
 
-        output = New IO.FileStream("", IO.FileMode.Create, IO.FileAccess.Write)
+        output = New IO.FileStream(Me.Filepath, IO.FileMode.Create, IO.FileAccess.Write)
         bw = New IO.BinaryWriter(output)
-
+        ' Raw is the stream as read, with the replaced channels written into it.
+        bw.Write(Raw)
         output.Close()
 
 
         Return True
 
 DIE:
+        If output IsNot Nothing Then output.Close()
         Return False
     End Function
 
+    ''' <summary>
+    ''' The channel is encoded again with DVI/IMA ADPCM into the sub-blocks it already has, in file
+    ''' order: a shorter sound is followed by silence, a longer one is cut at 4096 samples a
+    ''' sub-block. The encoder's state at the start of each sub-block goes into the channel's state
+    ''' table at computed_adpcmIndex, where the table has that entry, so that Decompress decodes what
+    ''' was encoded. The checks and messages are those of ivaudMono.Replace.
+    ''' </summary>
     Public Function Replace(ByVal Index As Integer, ByVal Filename As String) As Boolean Implements ivaud.Replace
+        If Not My.Computer.FileSystem.FileExists(Filename) Then Exit Function
 
+        Dim importVBADPCM As New ivaudADPCM
+        Dim tmpInfo As New ivaud.FileInfo
+        If Not importVBADPCM.CheckImport(Filename, channelInfo(Index).sampleRate, tmpInfo) Then Exit Function
+        Dim wav() As Byte = importVBADPCM.GetData(Filename)
+        Dim numSamples As Integer = tmpInfo.SubChunk2Size \ 2
+
+        ' Codes, states and channel fields are written into Raw, which Save writes out.
+        Dim bw As New IO.BinaryWriter(New IO.MemoryStream(Raw))
+        Dim oms As New IO.MemoryStream
+        Dim pcmOut As New IO.BinaryWriter(oms)
+        Dim enc As New DviAdpcmDecoder
+        Dim state As DviAdpcmDecoder.adpcmState
+        Dim sampleIndex As Integer = 0
+        Dim stateTableOffset As Integer = ChannelInfoBase() + channelInfo(Index).offsetAdpcmStateTable + 12
+
+        For blockIndex As Integer = 0 To Header.numBlocks - 1
+            For subBlockIndex As Integer = 0 To blockInfo(blockIndex).codeIndices.Length - 1
+                Dim codeIndex As codeIndices_struct = blockInfo(blockIndex).codeIndices(subBlockIndex)
+                If codeIndex.computed_channel = Index Then
+                    If codeIndex.computed_adpcmIndex < channelInfo(Index).adpcmInfo.states.Length Then
+                        channelInfo(Index).adpcmInfo.states(codeIndex.computed_adpcmIndex) = state
+                        bw.Seek(stateTableOffset + 3 * codeIndex.computed_adpcmIndex, IO.SeekOrigin.Begin)
+                        bw.Write(state.valprev)
+                        bw.Write(state.index)
+                    End If
+                    bw.Seek(blockInfo(blockIndex).computed_offset + sizeBlockHeader + BLOCK_SIZE * subBlockIndex, IO.SeekOrigin.Begin)
+                    ' Two samples a byte, low nibble first, as Decompress reads them.
+                    For i As Integer = 0 To BLOCK_SIZE - 1
+                        Dim code As Byte = 0
+                        For nibble As Integer = 0 To 1
+                            Dim sample As Short = 0
+                            If sampleIndex < numSamples Then sample = BitConverter.ToInt16(wav, 2 * sampleIndex)
+                            sampleIndex += 1
+                            code = code Or (enc.EncodeAdpcm(sample, state) << (4 * nibble))
+                            pcmOut.Write(state.valprev)
+                        Next
+                        bw.Write(code)
+                    Next
+                End If
+            Next
+        Next
+
+        ' The samples taken: the whole WAV, or as much as the channel's sub-blocks hold.
+        channelInfo(Index).numSamples16Bit = Math.Min(numSamples, sampleIndex)
+        channelInfo(Index).numSamplesInBytes = 2 * channelInfo(Index).numSamples16Bit
+        channelInfo(Index).sampleRate = tmpInfo.SampleRate
+        bw.Seek(ChannelInfoBase() + channelInfoHeader(Index).offset + 12, IO.SeekOrigin.Begin)
+        bw.Write(channelInfo(Index).numSamplesInBytes)
+        bw.Write(channelInfo(Index).numSamples16Bit)
+        bw.Write(channelInfo(Index).unk4)
+        bw.Write(channelInfo(Index).sampleRate)
+        PCM(Index).Data = oms.ToArray
+        bNeedSave = True
+        Return True
     End Function
 
     Public Function Extract(ByVal Index As Integer) As Array Implements ivaud.Extract
-        Dim tmp As Array = Nothing
-        Return tmp
+        Dim ivaudADPCM As New ivaudADPCM
+        Dim wavHeader As Byte() = ivaudADPCM.MakeHeader(GetInfo(Index))
+        ' New Byte(n) takes an upper bound, so the buffer is 44 + 2 * numSamples16Bit bytes plus
+        ' one trailing zero.
+        Dim buffer As Byte() = New Byte(44 + channelInfo(Index).numSamples16Bit * 2) {}
+
+        Array.Copy(wavHeader, 0, buffer, 0, 44)
+        ' Requires Decompress to have filled PCM(Index).Data with at least numSamples16Bit * 2
+        ' bytes.
+        Array.Copy(PCM(Index).Data, 0, buffer, 44, channelInfo(Index).numSamples16Bit * 2)
+        Return buffer
     End Function
 
     ''' <summary>
@@ -216,16 +289,8 @@ DIE:
 
     Public Sub Play(ByVal Index As Integer, Optional ByVal bLoop As Boolean = False) Implements ivaud.Play
 
-        Dim ivaudADPCM As New ivaudADPCM
-        Dim wavHeader As Byte() = ivaudADPCM.MakeHeader(GetInfo(Index))
-        ' New Byte(n) takes an upper bound, so the buffer is 44 + 2 * numSamples16Bit bytes plus
-        ' one trailing zero.
-        Dim buffer As Byte() = New Byte(44 + channelInfo(Index).numSamples16Bit * 2) {}
-
-        Array.Copy(wavHeader, 0, buffer, 0, 44)
-        ' Requires Decompress to have filled PCM(Index).Data with at least numSamples16Bit * 2
-        ' bytes.
-        Array.Copy(PCM(Index).Data, 0, buffer, 44, channelInfo(Index).numSamples16Bit * 2)
+        ' The same WAV image that Extract builds.
+        Dim buffer As Byte() = Extract(Index)
 
         If bLoop Then
             ' Background modes return at once; StopPlayback ends the sound, including a loop.
