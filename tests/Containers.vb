@@ -146,10 +146,10 @@ Friend Module Containers
     End Function
 
     ''' <summary>
-    ''' What frmMain.OpenIV does once its dialog gives a file name.
+    ''' What frmMain.OpenIV does once its dialog gives a file name, in a new window or in main.
     ''' </summary>
-    Function Opened(ByVal path As String) As frmMain
-        Dim main As New frmMain
+    Function Opened(ByVal path As String, Optional ByVal main As frmMain = Nothing) As frmMain
+        If main Is Nothing Then main = New frmMain
         main.Show()
         Select Case main.ivaudType.Type(path)
             Case ivaud.ivaudType.Mono : main.ivaud = New ivaudMono(path)
