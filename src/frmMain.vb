@@ -223,7 +223,7 @@ Public Class frmMain
                 If ChangedItems(i) Then
                     Dim ft As Font = New Font(.Font.FontFamily, .Font.Size, FontStyle.Bold, .Font.Unit)
                     LvI.Font = ft
-                    LvI.ForeColor = Color.FromArgb(0, 0, 0, 192)
+                    LvI.ForeColor = Color.FromArgb(0, 0, 192)
                 End If
                 .Items.Add(LvI)
             Next
