@@ -47,6 +47,11 @@ Public Class WindowTests
         Assert.Equal("43 KB", main.tsslSize.Text)
         main.lv.Items(1).Selected = True
         Assert.Equal("2 objects selected", main.tsslSelected.Text)
+        ' An imported entry stands out: bold, in a colour that is drawn.
+        main.ChangedItems(1) = True
+        CallPrivate(main, "UpdateList")
+        Assert.True(main.lv.Items(1).Font.Bold)
+        Assert.Equal(255, CInt(main.lv.Items(1).ForeColor.A))
     End Sub
 
     <Fact>
