@@ -521,7 +521,12 @@ Cancel:
     End Sub
 
     Private Sub VisitHomepageToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles VisitHomepageToolStripMenuItem.Click
-        System.Diagnostics.Process.Start("http://ivaud-tool.example/gtaivaud/")
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            'Mono's shell execute finds xdg-open for an address but never starts it
+            System.Diagnostics.Process.Start("xdg-open", "http://ivaud-tool.example/gtaivaud/")
+        Else
+            System.Diagnostics.Process.Start("http://ivaud-tool.example/gtaivaud/")
+        End If
     End Sub
 
     Private Sub tsbUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbUpdate.Click

@@ -131,6 +131,17 @@ Public Class WindowTests
     End Sub
 
     <Fact>
+    Public Sub VisitHomepageOpensTheAddress()
+        Dim opened As String = "/tmp/gtaivaud-opened.txt"
+        IO.File.Delete(opened)
+        Dim main As New frmMain
+        main.Show()
+        main.VisitHomepageToolStripMenuItem.PerformClick()
+        Assert.True(WaitFor(Function() IO.File.Exists(opened) AndAlso IO.File.ReadAllText(opened).EndsWith(vbLf)), "opened in " & opened)
+        Assert.Equal("http://ivaud-tool.example/gtaivaud/" & vbLf, IO.File.ReadAllText(opened))
+    End Sub
+
+    <Fact>
     Public Sub CheckForUpdateComparesTheServersVersion()
         Dim version As String = TempFile("version.txt")
         Dim settings = GTA_IVaud.My.MySettings.Default
