@@ -46,7 +46,7 @@ Public Class Hasher
 
         Try
             For i = 0 To UBound(bytes)
-                result = result + bytes(i)
+                result = Unchecked(result, bytes(i))
                 result = Unchecked(result, result << 10)
                 result = result Xor (result >> 6)
             Next

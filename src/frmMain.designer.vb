@@ -217,6 +217,7 @@ Partial Class frmMain
         'PlayOnSelectToolStripMenuItem
         '
         Me.PlayOnSelectToolStripMenuItem.Checked = True
+        Me.PlayOnSelectToolStripMenuItem.CheckOnClick = True
         Me.PlayOnSelectToolStripMenuItem.CheckState = System.Windows.Forms.CheckState.Checked
         Me.PlayOnSelectToolStripMenuItem.Enabled = False
         Me.PlayOnSelectToolStripMenuItem.Name = "PlayOnSelectToolStripMenuItem"

@@ -23,7 +23,7 @@ Public Class frmMain
 #Region "Initialize Procedures"
     ''' <summary>
     ''' Ends the whole process with End once any unsaved changes have been handled. Choosing Cancel
-    ''' in the prompt returns and keeps the program running.
+    ''' in the prompt, or a save that fails, returns and keeps the program running.
     ''' </summary>
     Private Sub ExitIV()
         StopPlayback()
@@ -33,6 +33,8 @@ Public Class frmMain
                 Exit Sub
             ElseIf result = MsgBoxResult.Yes Then
                 SaveIV()
+                ' A failed save leaves bNeedSave set; the changes stay open.
+                If ivaud.bNeedSave Then Exit Sub
             End If
         End If
         End
@@ -46,6 +48,8 @@ Public Class frmMain
                 Exit Sub
             ElseIf result = MsgBoxResult.Yes Then
                 SaveIV()
+                ' A failed save leaves bNeedSave set; the changes stay open.
+                If ivaud.bNeedSave Then Exit Sub
             End If
         End If
 
@@ -119,6 +123,8 @@ Public Class frmMain
                 Exit Sub
             ElseIf result = MsgBoxResult.Yes Then
                 SaveIV()
+                ' A failed save leaves bNeedSave set; the changes stay open.
+                If ivaud.bNeedSave Then Exit Sub
             End If
         End If
         lv.Items.Clear()
@@ -541,9 +547,8 @@ Cancel:
     Private Sub lv_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lv.SelectedIndexChanged
         UpdateStatusBar()
 
-        ' This tests Enabled, not Checked, so selecting one entry plays it whenever an archive is
-        ' open.
-        If PlayOnSelectToolStripMenuItem.Enabled Then
+        ' Selecting one entry plays it while the option is checked.
+        If PlayOnSelectToolStripMenuItem.Checked Then
             If lv.SelectedItems.Count = 1 Then
                 tsbPlay_Click(sender, e)
             End If

@@ -130,7 +130,7 @@ Public Class ivaudADPCM
         ' returned.
         Info.numChannels = Fmt.NumChannels
         Info.SampleRate = Fmt.SampleRate
-        Info.Samples16Bit = Fmt.BitsPerSample
+        Info.Samples16Bit = Data.Subchunk2Size / 2
         Info.SamplesInBytes = Data.Subchunk2Size
         Info.BitRate = Fmt.BitsPerSample
         Info.SubChunk2Size = Data.Subchunk2Size
@@ -155,8 +155,10 @@ Public Class ivaudADPCM
         End If
 
         Exit Function
-' Any failure, including a file shorter than 44 bytes, shows the message and returns False.
+' Any failure, including a file shorter than 44 bytes, closes the file, shows the message and
+' returns False. fs is still Nothing when opening the file failed.
 DIE:
+        If fs IsNot Nothing Then fs.Close()
         MsgBox("Unable to open file! Please make sure it isn't being used by another program.", , "File access error")
         Return False
     End Function

@@ -95,10 +95,11 @@ Public Class ivaudMono2
         End If
     End Sub
     ''' <summary>
-    ''' This has no error handler, so a missing file or a read past the end throws out of the
-    ''' constructor. Bad counts or sizes return False instead.
+    ''' Any exception, including a missing file, a read past the end or a negative size, lands at
+    ''' Err and yields False, as bad counts or sizes do.
     ''' </summary>
     Private Function Read() As Boolean Implements ivaud.Read
+        On Error GoTo Err
         Dim objFileStream As System.IO.FileStream
         Dim objBinaryReader As System.IO.BinaryReader
         Dim nIndex As Integer
@@ -199,6 +200,10 @@ Public Class ivaudMono2
         End With
         objFileStream.Close()
         Return True
+Err:
+        ' objFileStream is still Nothing when opening the file failed.
+        If objFileStream IsNot Nothing Then objFileStream.Close()
+        Return False
     End Function
     Private Function Save() As Boolean Implements ivaud.Save
         On Error GoTo Err

@@ -64,6 +64,9 @@ Public Class ContainerTests
         Assert.Equal({"Invalid Format", "Incompatible ADPCM: Non 16-Bit", "Incompatible ADPCM: Non Mono"}, refusals)
 
         Dim otherRate As String = Wav(Clip1, 44100)
+        Dim header As New ivaud.FileInfo
+        Assert.True(New ivaudADPCM().GetHeader(otherRate, header))
+        Assert.Equal(100, header.Samples16Bit)
         Assert.Equal({"SampleRate Warning"}, Answering(Sub() Assert.False(bank.Replace(0, otherRate)), DialogResult.No))
         Assert.Equal(22050, bank.GetInfo(0).SampleRate)
         Assert.False(bank.bNeedSave)

@@ -116,8 +116,8 @@ Friend Module Containers
     End Function
 
     ''' <summary>
-    ''' Runs action and answers each message box it shows, in turn, with the next of answers (the
-    ''' last one for any more); returns the boxes' titles.
+    ''' Runs action and answers each modal window it shows, in turn, with the next of answers (the
+    ''' last one for any more); returns the windows' titles.
     ''' </summary>
     Function Answering(ByVal action As Action, ParamArray answers() As DialogResult) As List(Of String)
         Dim titles As New List(Of String)
@@ -126,7 +126,7 @@ Friend Module Containers
         ' A box closes on its answer only once its modal loop runs, so it is answered at every tick.
         AddHandler timer.Tick, Sub()
                                    For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                       If f.Modal AndAlso f.GetType().Name.Contains("MessageBox") Then
+                                       If f.Modal Then
                                            If Not boxes.Contains(f) Then boxes.Add(f) : titles.Add(f.Text)
                                            f.DialogResult = answers(Math.Min(boxes.IndexOf(f), answers.Length - 1))
                                        End If

@@ -115,6 +115,16 @@ Public Class WindowTests
         Assert.Equal({"Save Changes?"}, Answering(Sub() CallPrivate(main, "CloseIV"), DialogResult.Cancel))
         Assert.Equal(2, main.lv.Items.Count)
         Assert.Equal({"Save Changes?"}, Answering(Sub() CallPrivate(main, "ExitIV"), DialogResult.Cancel))
+        ' A save that fails keeps the changes open: Close, Open and Exit stop after saying so.
+        Dim path As String = main.ivaud.Filepath
+        main.ivaud.Filepath = IO.Path.Combine(path & ".gone", "x.ivaud")
+        Dim failed() As String = {"Save Changes?", "Error saving ivaud"}
+        Assert.Equal(failed, Answering(Sub() CallPrivate(main, "CloseIV"), DialogResult.Yes, DialogResult.OK))
+        Assert.Equal(failed, Answering(Sub() CallPrivate(main, "OpenIV"), DialogResult.Yes, DialogResult.OK))
+        Assert.Equal(failed, Answering(Sub() CallPrivate(main, "ExitIV"), DialogResult.Yes, DialogResult.OK))
+        Assert.Equal(2, main.lv.Items.Count)
+        Assert.True(main.ivaud.bNeedSave)
+        main.ivaud.Filepath = path
         Assert.Equal({"Save Changes?"}, Answering(Sub() CallPrivate(main, "CloseIV"), DialogResult.Yes))
         Assert.Equal(0, main.lv.Items.Count)
         Assert.False(main.tsbSave.Enabled)
