@@ -45,7 +45,6 @@ Public Class ivaudADPCM
         Dim Fmt As New fmt_struct
         Dim Riff As New riff_struct
         Dim ms As New IO.MemoryStream
-        Dim buffer(44) As Byte
 
         Fmt.Subchunk1ID = FMT_ID
         Fmt.Subchunk1Size = 16
@@ -89,8 +88,7 @@ Public Class ivaudADPCM
 
         ' GetBuffer returns the stream's internal array, which can be longer than the 44 bytes
         ' written; callers copy only the first 44.
-        buffer = ms.GetBuffer
-        Return buffer
+        Return ms.GetBuffer
 
     End Function
 

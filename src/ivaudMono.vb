@@ -123,8 +123,7 @@ Public Class ivaudMono
             Next
             ' The fixed tables end at 28 + 48 * numBlocks, and the rest up to headerSize is
             ' padding. Example: 2 blocks end at 124, so a headerSize of 128 leaves 4 pad bytes.
-            Dim header_padSize As Integer = Header.headerSize - (28 + (Header.numBlocks * 32) + (Header.numBlocks * 16))
-            Dim header_pad_offset As Integer = 28 + (Header.numBlocks * 32) + (Header.numBlocks * 16)
+            Dim header_padSize As Integer = Header.headerSize - (SizeOf_Header + (Header.numBlocks * SizeOf_BlockInfo) + (Header.numBlocks * SizeOf_InfoHeader))
             If header_padSize > .BaseStream.Length Then GoTo Err
             ' The pad bytes are never read, so Pad holds zeros. Save writes header_padSize zero
             ' bytes, which keeps the written header exactly headerSize long.
@@ -226,14 +225,10 @@ Err:
         If Not My.Computer.FileSystem.FileExists(Filename) Then Exit Function
 
         Dim importVBADPCM As New ivaudADPCM
-        Dim tmpInfo As GTA_IVaud.ivaud.FileInfo
-        tmpInfo = New GTA_IVaud.ivaud.FileInfo
+        Dim tmpInfo As New ivaud.FileInfo
         If Not importVBADPCM.CheckImport(Filename, BlockInfo(Index).sampleRate, tmpInfo) Then Exit Function
         'Replace audio
-        Dim tmpData() As Byte
-        tmpData = importVBADPCM.GetData(Filename)
-        ReDim PCM(Index).Data(UBound(tmpData))
-        PCM(Index).Data = tmpData
+        PCM(Index).Data = importVBADPCM.GetData(Filename)
         ' UBound is one less than the array length. Save writes UBound bytes, so this
         ' count matches what lands in the file.
         BlockInfo(Index).numSamplesInBytes = UBound(PCM(Index).Data)
@@ -314,8 +309,7 @@ Err:
     End Sub
 
     Public Function GetWaveForm(ByVal Index As Integer) As Array Implements ivaud.GetWaveForm
-        Dim tmpArray As Array = Nothing
-        Return tmpArray
+        Return Nothing
     End Function
 
     Public Property Type() As ivaud.ivaudType Implements ivaud.Type

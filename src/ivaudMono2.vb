@@ -293,11 +293,10 @@ Err:
         ' used.
         tmpHeader = tmpVBADPCM.MakeHeader(GetInfo(Index))
         'Copy Audio To Extended Header
-        Dim tmpFile() As Byte, tmpLen As Integer
-        tmpLen = UBound(tmpHeader)
-        ' An upper bound of 43 + UBound + 1 gives a length of 45 + numSamplesInBytes: 44 header
-        ' bytes plus every element of Data.
-        ReDim tmpFile(43 + UBound(PCM(Index).Data) + 1)
+        Dim tmpFile() As Byte
+        ' An upper bound of 44 + UBound gives a length of 45 + numSamplesInBytes: 44 header bytes
+        ' plus every element of Data.
+        ReDim tmpFile(44 + UBound(PCM(Index).Data))
         Array.Copy(tmpHeader, 0, tmpFile, 0, 44) 'Copy Header
         ' Copies UBound(Data) bytes, which equals numSamplesInBytes: all the bytes read for the
         ' clip.
@@ -338,8 +337,7 @@ Err:
     End Sub
 
     Public Function GetWaveForm(ByVal Index As Integer) As Array Implements ivaud.GetWaveForm
-        Dim tmpArray As Array = Nothing
-        Return tmpArray
+        Return Nothing
     End Function
 
     Public Property Type() As ivaud.ivaudType Implements ivaud.Type

@@ -116,10 +116,7 @@ Partial Public Class ivaudMulti
     Public blockInfoHeader() As blockInfoHeader_struct
     Public blockInfo() As blockInfo_struct
 
-    ''' <summary>
-    ''' Declared without a type, so it is an Object and arithmetic with it is late-bound.
-    ''' </summary>
-    Public sizeBlockHeader = BLOCK_SIZE
+    Public sizeBlockHeader As Integer = BLOCK_SIZE
     Public bInitialized As Boolean = False
 
     ''' <summary>
@@ -240,8 +237,8 @@ DIE:
     End Function
 
     Public Function Extract(ByVal Index As Integer) As Array Implements ivaud.Extract
-        Dim ivaudADPCM As New ivaudADPCM
-        Dim wavHeader As Byte() = ivaudADPCM.MakeHeader(GetInfo(Index))
+        Dim tmpVBADPCM As New ivaudADPCM
+        Dim wavHeader As Byte() = tmpVBADPCM.MakeHeader(GetInfo(Index))
         ' New Byte(n) takes an upper bound, so the buffer is 44 + 2 * numSamples16Bit bytes plus
         ' one trailing zero.
         Dim buffer As Byte() = New Byte(44 + channelInfo(Index).numSamples16Bit * 2) {}
@@ -259,7 +256,6 @@ DIE:
     ''' </summary>
     Public Function GetInfo(ByVal Index As Integer) As ivaud.FileInfo Implements ivaud.GetInfo
         Dim f As New ivaud.FileInfo
-        Dim PlayTime As String
 
         f.SampleRate = channelInfo(Index).sampleRate
         f.Hash = channelInfo(Index).hash
@@ -271,18 +267,13 @@ DIE:
         f.isCompressed = True
         f.SubChunk2Size = channelInfo(Index).numSamplesInBytes
 
-        Dim offset As Long
-
         ' Works out to numSamples16Bit / sampleRate seconds, rounded to a whole number when stored
         ' in the Long. Example: 441000 samples at 22050 Hz gives 20 seconds. A sampleRate of 0
         ' makes the quotient infinite and the conversion throws.
-        offset = (channelInfo(Index).numSamples16Bit / (channelInfo(Index).sampleRate * 2)) * 2
+        Dim tmpTimeSeconds As Long = (channelInfo(Index).numSamples16Bit / (channelInfo(Index).sampleRate * 2)) * 2
 
         ' Counting from midnight, "mm:ss" wraps after an hour, so 3700 seconds shows as 01:40.
-        Dim dtm = DateAdd("s", offset, "00:00")
-        PlayTime = Format(dtm, "mm:ss")
-
-        f.PlayTime = PlayTime
+        f.PlayTime = Format(DateAdd("s", tmpTimeSeconds, "00:00"), "mm:ss")
 
         Return f
     End Function
@@ -306,8 +297,7 @@ DIE:
         My.Computer.Audio.Stop()
     End Sub
     Public Function GetWaveForm(ByVal Index As Integer) As Array Implements ivaud.GetWaveForm
-        Dim tmp As Array = Nothing
-        Return tmp
+        Return Nothing
     End Function
 
     Private Sub DecompressPCM(ByVal channelIndex As Integer)
@@ -387,14 +377,12 @@ DIE:
             bw(subBlockIndex).Seek(40, IO.SeekOrigin.Begin)
             bw(subBlockIndex).Write(oms(subBlockIndex).Length - 44)
 
-            ReDim PCM(subBlockIndex).Data(oms(subBlockIndex).Length)
             PCM(subBlockIndex).Data = oms(subBlockIndex).GetBuffer
 
             bw(subBlockIndex).Close()
             oms(subBlockIndex).Close()
         Next
 
-        s.Close()
         s.Close()
         br.Close()
 
