@@ -65,14 +65,14 @@ Public Class frmMain
         ofd.ShowDialog()
         If ofd.FileName = "" Then Exit Sub 'if cancel, then exit sub
 
-        Dim result2 As ivaud.ivaudType = ivaudType.Type(ofd.FileName)
+        Dim fileType As ivaud.ivaudType = ivaudType.Type(ofd.FileName)
 
-        If result2 = ivaud.ivaudType.Mono Then ivaud = New ivaudMono(ofd.FileName)
-        If result2 = ivaud.ivaudType.Mono2 Then ivaud = New ivaudMono2(ofd.FileName)
-        If result2 = ivaud.ivaudType.Multi Then ivaud = New ivaudMulti(ofd.FileName)
+        If fileType = ivaud.ivaudType.Mono Then ivaud = New ivaudMono(ofd.FileName)
+        If fileType = ivaud.ivaudType.Mono2 Then ivaud = New ivaudMono2(ofd.FileName)
+        If fileType = ivaud.ivaudType.Multi Then ivaud = New ivaudMulti(ofd.FileName)
         ' An unrecognised file exits before ChangedItems or the list are touched, so the archive
         ' already open stays loaded.
-        If result2 = ivaud.ivaudType.Null Then MsgBox("The selected file is not a valid ivaud file.", MsgBoxStyle.OkOnly, "Unable to open file") : Exit Sub
+        If fileType = ivaud.ivaudType.Null Then MsgBox("The selected file is not a valid ivaud file.", MsgBoxStyle.OkOnly, "Unable to open file") : Exit Sub
 
         ' One change flag per entry. This must run before SetControls and UpdateList, which both
         ' index ChangedItems. If there are zero entries, this gives an empty array.
@@ -174,7 +174,7 @@ Public Class frmMain
                         ' x is an Integer, so the running total is rounded to a whole KB after
                         ' each addition. For example, two entries of 1536 bytes give 0 + 1.5 = 2,
                         ' then 2 + 1.5 = 4.
-                        x += CStr(Math.Round(CDec(ivaud.GetInfo(i).SamplesInBytes)) / 1024)
+                        x += ivaud.GetInfo(i).SamplesInBytes / 1024
                     End If
                 Next
                 tsslSize.Text = x & " KB"
@@ -210,7 +210,7 @@ Public Class frmMain
                 End If
                 s(2) = Math.Round(ivaud.GetInfo(i).SamplesInBytes / 1024, 0)
                 s(3) = ivaud.GetInfo(i).PlayTime
-                s(4) = CUInt(ivaud.GetInfo(i).SampleRate) & "Hz"
+                s(4) = ivaud.GetInfo(i).SampleRate & "Hz"
                 If CInt(s(2)) < 1 Then
                     s(2) = ivaud.GetInfo(i).SamplesInBytes & " b"
                 Else
